@@ -120,6 +120,10 @@ Public Class clsRS232Base
         End Set
     End Property
 
+    Protected Overrides Function CommSettings() As CommBaseSettings
+        Return New CommBaseSettings With {.port = strCOMPort, .baudRate = baudrate, .parity = cbpParity, .dataBits = databits, .stopBits = cbpStopBits}
+    End Function
+
     Protected Overrides Sub OnRxLine(ByVal strReceived As String)
         Dim strdChanges As strdChangedChars
         ' Substitutions run in the order they were added. SendRS232 applies each pair the other

@@ -188,7 +188,7 @@ Public Class clsSyrono6300
 
         If CommsChannel Is Nothing Then CommsChannel = New SerialComms
 
-        CommsChannel.OpenPort(strPort, 1200, 7, SerialComms.Parity.Odd, SerialComms.StopBits.One)
+        CommsChannel.OpenPort(strPort, 1200, 7, JH.CommBase.CommBase.Parity.odd, JH.CommBase.CommBase.StopBits.one)
 
         Absorbance = New LiveReading(-0.3, 1.999, 6, 3)
 
@@ -259,7 +259,7 @@ Public Class clsSyrono6305
     Public Sub New(ByVal strPort As String)
         If CommsChannel Is Nothing Then CommsChannel = New SerialComms
 
-        CommsChannel.OpenPort(strPort, 1200, 7, SerialComms.Parity.Odd, SerialComms.StopBits.One)
+        CommsChannel.OpenPort(strPort, 1200, 7, JH.CommBase.CommBase.Parity.odd, JH.CommBase.CommBase.StopBits.one)
 
         Absorbance = New LiveReading(-0.3, 1.999, 6, 3)
 
