@@ -28,7 +28,7 @@ Public Class LiveReading
             ElseIf dblValue > dblMaxValue Then
                 strValue = "OVER"
             Else
-                strValue = FormatNumber(dblValue, CInt(intDecimals))
+                strValue = FormatNumber(dblValue, CInt(intDecimals), , , TriState.False)
             End If
 
             'right-align the string in a fixed width

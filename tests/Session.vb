@@ -85,14 +85,26 @@ Public Class Session
     End Function
 
     Public Shared Sub Click(ByVal ctlRoot As Control, ByVal strName As String)
-        Find(Of Button)(ctlRoot, strName).PerformClick()
+        Reveal(Find(Of Button)(ctlRoot, strName)).PerformClick()
     End Sub
+
+    ''' <summary>
+    ''' Selects the tab pages that hold the control, as a user does before using it.
+    ''' </summary>
+    Public Shared Function Reveal(Of T As Control)(ByVal ctlShown As T) As T
+        Dim ctlParent As Control = ctlShown
+        Do While ctlParent IsNot Nothing
+            If TypeOf ctlParent Is TabPage Then CType(ctlParent.Parent, TabControl).SelectedTab = CType(ctlParent, TabPage)
+            ctlParent = ctlParent.Parent
+        Loop
+        Return ctlShown
+    End Function
 
     ''' <summary>
     ''' Clicks a toolbar button as the mouse does, through the toolbar's ButtonClick.
     ''' </summary>
     Public Shared Sub ClickToolBar(ByVal ctlRoot As Control, ByVal strToolBar As String, ByVal intButton As Integer)
-        Dim tlbBar As ToolBar = Find(Of ToolBar)(ctlRoot, strToolBar)
+        Dim tlbBar As ToolBar = Reveal(Find(Of ToolBar)(ctlRoot, strToolBar))
         Dim mthClick As MethodInfo = GetType(ToolBar).GetMethod("OnButtonClick", BindingFlags.NonPublic Or BindingFlags.Instance)
         mthClick.Invoke(tlbBar, {New ToolBarButtonClickEventArgs(tlbBar.Buttons(intButton))})
     End Sub
@@ -101,7 +113,7 @@ Public Class Session
     ''' Types into a text box and leaves it, so that its Validated handler runs.
     ''' </summary>
     Public Shared Sub Enter(ByVal ctlRoot As Control, ByVal strName As String, ByVal strText As String)
-        Dim txtBox As Control = ctlRoot.Controls.Find(strName, True)(0)
+        Dim txtBox As Control = Reveal(ctlRoot.Controls.Find(strName, True)(0))
         txtBox.Text = strText
         Dim mthValidated As MethodInfo = GetType(Control).GetMethod("OnValidated", BindingFlags.NonPublic Or BindingFlags.Instance)
         mthValidated.Invoke(txtBox, {EventArgs.Empty})

@@ -1,0 +1,102 @@
+Imports System.Text.RegularExpressions
+
+''' <summary>
+''' Jobs 7 to 11 on the Photometrics tab, and the tab locking of job 4.
+''' </summary>
+Public Class PhotometricsTests
+
+    Private Shared Function Live(ByVal sesRun As Session, ByVal strLabel As String) As String
+        Return Session.Find(Of Label)(sesRun.Photometrics, strLabel).Text.Trim()
+    End Function
+
+    Private Shared Function Data(ByVal sesRun As Session) As String
+        Return Session.Find(Of TextBox)(sesRun.Photometrics, "txtData").Text
+    End Function
+
+    <Fact>
+    Public Sub LiveReadingsFollowTheSample()
+        Using sesRun As New Session
+            Dim sinInstrument As StandIn = sesRun.Instrument("6305")
+            sesRun.StartAndOk()
+            sinInstrument.Sample("0.25")
+            Session.WaitFor(Function() Live(sesRun, "lblRealtimePCT") = "56.2", "%T of 0.25 Abs")
+            Assert.Equal("0.250", Live(sesRun, "lblRealtimeAbs"))
+            Assert.Equal("500", Live(sesRun, "lblRealtimeNM"))
+            sinInstrument.Sample("2.5")
+            Session.WaitFor(Function() Live(sesRun, "lblRealtimePCT") = "0.3", "%T of 2.5 Abs")
+            Assert.Equal("OVER", Live(sesRun, "lblRealtimeAbs"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub GotoClampsToTheModelsRangeAndIgnoresAnEmptyEntry()
+        For Each strCase As String In {"6300 2000 G1000", "6305 150 G198"}
+            Dim strPart() As String = strCase.Split(" "c)
+            Using sesRun As New Session
+                Dim sinInstrument As StandIn = sesRun.Instrument(strPart(0))
+                sesRun.StartAndOk()
+                Session.Click(sesRun.Photometrics, "cmdGoto")
+                Session.Enter(sesRun.Photometrics, "txtGotoWavelength", strPart(1))
+                Session.Click(sesRun.Photometrics, "cmdGoto")
+                Session.WaitFor(Function() sinInstrument.Commands().Contains(strPart(2)), strPart(2))
+                Assert.Equal({"*", strPart(2)}, sinInstrument.Commands())
+                Session.WaitFor(Function() Live(sesRun, "lblRealtimeNM") = strPart(2).Substring(1), "the new wavelength " & strCase & " " & Live(sesRun, "lblRealtimeNM") & String.Join(",", sinInstrument.Lines()))
+            End Using
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub CalToBlankOn6300ZeroesAtBothWavelengthsAndTheNextReadWritesTheHeader()
+        Using sesRun As New Session
+            Dim sinInstrument As StandIn = sesRun.Instrument("6300")
+            sesRun.StartAndOk()
+            sinInstrument.Sample("0.2")
+            Session.Click(sesRun.Photometrics, "cmdCalToBlank")
+            Assert.Equal({"*", "SC", "Z", "SO", "Z"}, sinInstrument.Commands())
+            sinInstrument.Sample("0.5")
+            Session.WaitFor(Function() Live(sesRun, "lblRealtimeAbs") = "0.300" AndAlso Live(sesRun, "lblRealtimePCT") = "50.1", "the reading against the blank")
+            Session.Click(sesRun.Photometrics, "cmdSingleRead")
+            Dim strLines() As String = Data(sesRun).Split({vbCrLf}, StringSplitOptions.RemoveEmptyEntries)
+            Assert.Equal("6300 CALIBRATION DATA", strLines(1))
+            Assert.Matches("^Wavelength: +500 nm$", strLines(3))
+            Assert.Matches("^Demo\. Day: +1 of 30$", strLines(4))
+            Assert.Equal("No.     Abs      %T    nm     Date     Time", strLines(6))
+            Assert.Matches("^000   0\.300    50\.1   500 \d\d/\d\d/\d\d \d\d:\d\d:\d\d$", strLines(7))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ReadWritesOneLineWithoutAHeaderBeforeACalibration()
+        Using sesRun As New Session
+            Dim sinInstrument As StandIn = sesRun.Instrument("6305")
+            sesRun.StartAndOk()
+            sinInstrument.Sample("0.1")
+            Session.WaitFor(Function() Live(sesRun, "lblRealtimePCT") = "79.4", "%T of 0.1 Abs")
+            Session.Click(sesRun.Photometrics, "cmdSingleRead")
+            Assert.Matches("^001   0\.100    79\.4   500 " & Format(Now, "dd/MM/yy") & " \d\d:\d\d:\d\d\r\n$", Data(sesRun))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AutoReadReadsEverySecondAndLocksTheOtherTabsUntilStopped()
+        Using sesRun As New Session
+            sesRun.Instrument("6305")
+            sesRun.StartAndOk()
+            Dim tbcMain As TabControl = Session.Find(Of TabControl)(sesRun.Main, "tbcMain")
+            Dim chkAuto As CheckBox = Session.Reveal(Session.Find(Of CheckBox)(sesRun.Photometrics, "chkAutoSample"))
+            Session.Enter(sesRun.Photometrics, "txtSampleRate", "0")
+            Assert.Equal("1", Session.Find(Of TextBox)(sesRun.Photometrics, "txtSampleRate").Text)
+            chkAuto.Checked = True
+            Assert.Equal({False, True, False}, tbcMain.TabPages.Cast(Of TabPage).Select(Function(tbp) tbp.Enabled))
+            ' A click on a disabled tab is swallowed.
+            Dim rctHome As Rectangle = tbcMain.GetTabRect(0)
+            Dim msgClick As Message = Message.Create(tbcMain.Handle, &H201, New IntPtr(1), New IntPtr((rctHome.Top + 5) << 16 Or (rctHome.Left + 5)))
+            GetType(TabControlEx).GetMethod("WndProc", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(tbcMain, {msgClick})
+            Assert.Equal("Photometrics", tbcMain.SelectedTab.Text)
+            Session.WaitFor(Function() Regex.Matches(Data(sesRun), "\r\n").Count = 2, "two readings", 4)
+            chkAuto.Checked = False
+            Assert.Equal("Start", chkAuto.Text)
+            Assert.True(tbcMain.TabPages.Cast(Of TabPage).All(Function(tbp) tbp.Enabled))
+        End Using
+    End Sub
+End Class
