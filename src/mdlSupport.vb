@@ -130,8 +130,8 @@ Module mdlSupport
     ''' <summary>
     ''' Appends one line in UTF-16 (Encoding.Unicode), so readers must open the log with that
     ''' encoding. The lock is taken before the Try and released in Finally, so every exit path
-    ''' releases it. A file name with no backslash makes LastIndexOf return -1, and Remove then
-    ''' throws.
+    ''' releases it. A file name with no directory separator makes LastIndexOf return -1, and
+    ''' Remove then throws.
     ''' </summary>
     Public Sub WriteToLogFile(ByVal strFileName As String, ByVal strText As String, ByVal booAddPath As Boolean)
 
@@ -150,8 +150,8 @@ Module mdlSupport
         Try
             'Check For path
             strFilePath = strFileName.Remove( _
-                strFileName.LastIndexOf("\"), _
-                strFileName.Length - strFileName.LastIndexOf("\"))
+                strFileName.LastIndexOf(IO.Path.DirectorySeparatorChar), _
+                strFileName.Length - strFileName.LastIndexOf(IO.Path.DirectorySeparatorChar))
 
             If Not System.IO.Directory.Exists(strFilePath) Then
                 ' This exception is caught by the Catch below and rethrown as eException carrying

@@ -12,6 +12,28 @@ Public Class Session
 
     Public Main As MainForm
     Private ReadOnly colStandIns As New List(Of StandIn)
+    Private ReadOnly tmrWatchdog As New Timer With {.Interval = 500}
+    Private ReadOnly dicShownSince As New Dictionary(Of Form, Date)
+    Private ReadOnly colUnanswered As New List(Of String)
+
+    Public Sub New()
+        AddHandler tmrWatchdog.Tick, AddressOf CloseUnansweredDialogs
+        tmrWatchdog.Start()
+    End Sub
+
+    ''' <summary>
+    ''' A modal dialog that no answer takes would hang the run: after five seconds it is closed,
+    ''' and the test fails when the session ends.
+    ''' </summary>
+    Private Sub CloseUnansweredDialogs(ByVal sender As Object, ByVal e As EventArgs)
+        For Each frm As Form In Application.OpenForms.Cast(Of Form).Where(Function(frmOpen) frmOpen.Visible AndAlso frmOpen.Modal).ToList()
+            If Not dicShownSince.ContainsKey(frm) Then dicShownSince(frm) = Now
+            If Now - dicShownSince(frm) > TimeSpan.FromSeconds(5) Then
+                colUnanswered.Add(frm.Text & ": " & MessageText(frm))
+                frm.Close()
+            End If
+        Next
+    End Sub
 
     Shared Sub New()
         ' A fault in an event handler fails the test instead of opening Mono's error dialog.
@@ -59,6 +81,7 @@ Public Class Session
     End Function
 
     Public Sub Dispose() Implements IDisposable.Dispose
+        tmrWatchdog.Dispose()
         If Main IsNot Nothing Then Main.Dispose()
         For Each frm As Form In Application.OpenForms.Cast(Of Form).ToList()
             frm.Dispose()
@@ -69,6 +92,7 @@ Public Class Session
         For intPort As Integer = 1 To 4
             Environment.SetEnvironmentVariable("COM" & intPort, Nothing)
         Next
+        If colUnanswered.Any() Then Throw New Xunit.Sdk.XunitException("Unexpected dialogs: " & String.Join(" | ", colUnanswered))
     End Sub
 
     Public Shared Function Find(Of T As Control)(ByVal ctlRoot As Control, ByVal strName As String) As T
@@ -165,11 +189,18 @@ Public Class Session
         Dim colText As New List(Of String)
         WhenShown(Function(frm) frm.GetType().Name = "MessageBoxForm",
                   Sub(frm)
-                      ' Mono's message box form keeps its text in this field.
-                      colText.Add(CStr(frm.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(frm)))
+                      colText.Add(MessageText(frm))
                       frm.Close()
                   End Sub)
         Return colText
+    End Function
+
+    ''' <summary>
+    ''' The text of a message box: Mono's message box form keeps it in msgbox_text.
+    ''' </summary>
+    Public Shared Function MessageText(ByVal frm As Form) As String
+        Dim fldText As FieldInfo = frm.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
+        Return If(fldText Is Nothing, "", CStr(fldText.GetValue(frm)))
     End Function
 
     ''' <summary>
@@ -186,6 +217,51 @@ Public Class Session
                       End If
                   End Sub)
     End Sub
+
+    ''' <summary>
+    ''' Clicks, then counts the pages of the print preview that opens, laid out again through its
+    ''' document, and closes it.
+    ''' </summary>
+    Public Shared Function PreviewPages(ByVal subClick As Action) As Integer
+        Dim intPages As Integer = -1
+        WhenShown(Function(frm) TypeOf frm Is PrintPreviewDialog,
+                  Sub(frm)
+                      Dim ppcPages As New Drawing.Printing.PreviewPrintController
+                      Dim docShown As Drawing.Printing.PrintDocument = CType(frm, PrintPreviewDialog).Document
+                      docShown.PrintController = ppcPages
+                      docShown.Print()
+                      intPages = ppcPages.GetPreviewPageInfo().Length
+                      frm.Close()
+                  End Sub)
+        subClick()
+        Return intPages
+    End Function
+
+    ''' <summary>
+    ''' Clicks, answers the print dialog with OK and waits for the PDF that the printer stand-in
+    ''' writes to ~/PDF. Returns its page count.
+    ''' </summary>
+    Public Shared Function PrintedPages(ByVal subClick As Action) As Integer
+        Dim strPdfFolder As String = Path.Combine(Environment.GetEnvironmentVariable("HOME"), "PDF")
+        Directory.CreateDirectory(strPdfFolder)
+        Dim colBefore As String() = Directory.GetFiles(strPdfFolder)
+        WhenShown(Function(frm) frm.Text = "Print" AndAlso Controls(Of Button)(frm).Any(Function(btn) btn.Text = "OK"),
+                  Sub(frm) Controls(Of Button)(frm).First(Function(btn) btn.Text = "OK").PerformClick())
+        subClick()
+        Dim strPdf As String = Nothing
+        WaitFor(Function()
+                    strPdf = Directory.GetFiles(strPdfFolder).Except(colBefore).FirstOrDefault()
+                    Return strPdf IsNot Nothing
+                End Function, "the printed PDF", 30)
+        Dim strInfo As String = Nothing
+        WaitFor(Function()
+                    Dim prcInfo As Process = Process.Start(New ProcessStartInfo("pdfinfo", """" & strPdf & """") With {.UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = True})
+                    strInfo = prcInfo.StandardOutput.ReadToEnd()
+                    prcInfo.WaitForExit()
+                    Return strInfo.Contains("Pages:")
+                End Function, "a whole PDF")
+        Return CInt(strInfo.Split({vbLf}, StringSplitOptions.None).First(Function(strLine) strLine.StartsWith("Pages:")).Substring(6))
+    End Function
 
     ''' <summary>
     ''' A fresh folder for the files that a test writes.
