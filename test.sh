@@ -3,6 +3,7 @@
 set -e
 cd "$(dirname "$0")"
 dotnet build tests/tests.vbproj -nologo -v q -clp:ErrorsOnly
+[ "$(id -u)" = 0 ] && bash stubs/printer.sh
 export MONO_REGISTRY_PATH=$(mktemp -d) MONO_IOMAP=all
 runner=~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe
 set +e
