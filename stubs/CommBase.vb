@@ -31,14 +31,11 @@ Namespace JH.CommBase
 
     Public MustInherit Class CommBase
         Public Enum Parity
-            none
             odd
-            even
         End Enum
 
         Public Enum StopBits
             one
-            two
         End Enum
 
         Public Enum PortStatus
