@@ -9,6 +9,13 @@ Public Class PhotometricsTests
         Return Session.Find(Of Label)(sesRun.Photometrics, strLabel).Text.Trim()
     End Function
 
+    ''' <summary>
+    ''' Waits until both polled values show the sample: A and T are asked in turn, so one can lag.
+    ''' </summary>
+    Private Shared Sub WaitForReading(ByVal sesRun As Session, ByVal strAbs As String, ByVal strPct As String)
+        Session.WaitFor(Function() Live(sesRun, "lblRealtimeAbs") = strAbs AndAlso Live(sesRun, "lblRealtimePCT") = strPct, strAbs & " Abs and " & strPct & " %T")
+    End Sub
+
     Private Shared Function Data(ByVal sesRun As Session) As String
         Return Session.Find(Of TextBox)(sesRun.Photometrics, "txtData").Text
     End Function
@@ -19,12 +26,10 @@ Public Class PhotometricsTests
             Dim sinInstrument As StandIn = sesRun.Instrument("6305")
             sesRun.StartAndOk()
             sinInstrument.Sample("0.25")
-            Session.WaitFor(Function() Live(sesRun, "lblRealtimePCT") = "56.2", "%T of 0.25 Abs")
-            Assert.Equal("0.250", Live(sesRun, "lblRealtimeAbs"))
+            WaitForReading(sesRun, "0.250", "56.2")
             Assert.Equal("500", Live(sesRun, "lblRealtimeNM"))
             sinInstrument.Sample("2.5")
-            Session.WaitFor(Function() Live(sesRun, "lblRealtimePCT") = "0.3", "%T of 2.5 Abs")
-            Assert.Equal("OVER", Live(sesRun, "lblRealtimeAbs"))
+            WaitForReading(sesRun, "OVER", "0.3")
         End Using
     End Sub
 
@@ -54,7 +59,7 @@ Public Class PhotometricsTests
             Session.Click(sesRun.Photometrics, "cmdCalToBlank")
             Assert.Equal({"*", "SC", "Z", "SO", "Z"}, sinInstrument.Commands())
             sinInstrument.Sample("0.5")
-            Session.WaitFor(Function() Live(sesRun, "lblRealtimeAbs") = "0.300" AndAlso Live(sesRun, "lblRealtimePCT") = "50.1", "the reading against the blank")
+            WaitForReading(sesRun, "0.300", "50.1")
             Session.Click(sesRun.Photometrics, "cmdSingleRead")
             Dim strLines() As String = Data(sesRun).Split({vbCrLf}, StringSplitOptions.RemoveEmptyEntries)
             Assert.Equal("6300 CALIBRATION DATA", strLines(1))
@@ -71,7 +76,7 @@ Public Class PhotometricsTests
             Dim sinInstrument As StandIn = sesRun.Instrument("6305")
             sesRun.StartAndOk()
             sinInstrument.Sample("0.1")
-            Session.WaitFor(Function() Live(sesRun, "lblRealtimePCT") = "79.4", "%T of 0.1 Abs")
+            WaitForReading(sesRun, "0.100", "79.4")
             Session.Click(sesRun.Photometrics, "cmdSingleRead")
             Assert.Matches("^001   0\.100    79\.4   500 " & Format(Now, "dd/MM/yy") & " \d\d:\d\d:\d\d\r\n$", Data(sesRun))
         End Using
