@@ -378,7 +378,9 @@ Public Class ConcentrationControlClass
                 gbDataLogging.Enabled = True
                 tlbTextWindowPrint.Enabled = True
                 If booDataMissed Then
-                    Throw New clsMessaging(enudExceptionTypes.DiscardedWrite)
+                    ' Reported here rather than thrown, so the tabs and the timer below are still
+                    ' restored.
+                    Call New clsMessaging(enudExceptionTypes.DiscardedWrite).Report()
                 End If
                 RaiseEvent ModeChangeEnable(True)
             End If
@@ -487,19 +489,25 @@ Public Class ConcentrationControlClass
     End Sub
 
     Private Sub cmdUpdateInstrument_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdUpdateInstrument.Click
-        ' Only range-checked values reach the instrument.
-        ValidateMethodParameters()
-        Conc_Mode_Busy("Updating Instrument")
-        Dim dblReturned As Double = cliInstrument.GotoWavelength(Val(txtWavelength.Text))
-        ' The wavelength the instrument returns is shown rounded to whole nanometres.
-        txtWavelength.Text = Format$(dblReturned, "0")
-        ' This blocks the UI thread for half a second between the wavelength and factor commands.
-        Threading.Thread.Sleep(500)
-        dblReturned = cliInstrument.SetFactor(Val(txtFactor.Text))
-        txtFactor.Text = Format$(dblReturned, "0.000")
-        ' The highlight is cleared only after both values have been sent.
-        MakeMeNoticable(cmdUpdateInstrument, False)
-        Conc_Mode_Busy()
+        Try
+            ' Only range-checked values reach the instrument.
+            ValidateMethodParameters()
+            Conc_Mode_Busy("Updating Instrument")
+            Dim dblReturned As Double = cliInstrument.GotoWavelength(Val(txtWavelength.Text))
+            ' The wavelength the instrument returns is shown rounded to whole nanometres.
+            txtWavelength.Text = Format$(dblReturned, "0")
+            ' This blocks the UI thread for half a second between the wavelength and factor
+            ' commands.
+            Threading.Thread.Sleep(500)
+            dblReturned = cliInstrument.SetFactor(Val(txtFactor.Text))
+            txtFactor.Text = Format$(dblReturned, "0.000")
+            ' The highlight is cleared only after both values have been sent.
+            MakeMeNoticable(cmdUpdateInstrument, False)
+            Conc_Mode_Busy()
+        Catch myError As clsMessaging
+            myError.Report()
+            Conc_Mode_Busy()
+        End Try
     End Sub
 
     Private Sub txtWavelength_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtWavelength.Validated

@@ -58,6 +58,8 @@ Public Class DetectInstrument
         ' answered.
         If (strType <> "6300") And (strType <> "6305") Then
             booResult = False
+            ' An unrecognised reply is not kept, so no instrument reads as None.
+            strType = "None"
         End If
 
         Select Case strType

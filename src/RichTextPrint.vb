@@ -55,6 +55,7 @@ Public Class RichTextPrint
         sngHeight = e.Graphics.MeasureString(strTemp, font).Width
         sngWidth = sngHeight
         e.Graphics.DrawString(strTemp, font, System.Drawing.Brushes.Black, New System.Drawing.RectangleF(e.MarginBounds.Right - sngWidth, e.MarginBounds.Bottom - sngFooterHeight, sngWidth, sngFooterHeight), New StringFormat)
+        font.Dispose()
 
         ' Check for more pages
         If m_nFirstCharOnPage < richTextBoxEx1.TextLength Then

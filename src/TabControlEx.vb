@@ -62,7 +62,9 @@ Public Class TabControlEx
 
         If TabPages(e.Index).Enabled Then
             sbrush = Brushes.Black
-            TabPages(e.Index).Focus()
+            ' Focus goes to the page only while nothing in the control holds it, so painting never
+            ' takes it from the user's control.
+            If Not ContainsFocus Then TabPages(e.Index).Focus()
         Else
             sbrush = Brushes.Gray
         End If
@@ -77,6 +79,7 @@ Public Class TabControlEx
             e.Graphics.FillRectangle(bkBrush, e.Bounds)
             fontBold = New Font(e.Font, FontStyle.Bold)
             e.Graphics.DrawString(TabPages(e.Index).Text, fontBold, sbrush, boundsRect, strFormat)
+            fontBold.Dispose()
             Dim intx As Integer
             intx = 5
             Dim inty As Integer
@@ -88,6 +91,8 @@ Public Class TabControlEx
             Dim inty As Integer
             inty = 4
         End If
+        bkBrush.Dispose()
+        strFormat.Dispose()
 
 
     End Sub

@@ -66,9 +66,10 @@ Public Class TextPrint
             ' heights.
             sngTemp = CType(System.Math.Ceiling((sngHeight / 800)) * sngLineHeight, Single) 'How many lines?
 
-            ' A line is placed only if twice its height fits above the bottom margin. Otherwise
-            ' the page ends, and bigcount is not advanced, so the same line starts the next page.
-            If intTop + 2 * sngTemp < e.MarginBounds.Bottom Then
+            ' A line is placed only if twice its height fits above the bottom margin, or if it
+            ' starts the page, so that a line too tall for that still prints. Otherwise the page
+            ' ends, and bigcount is not advanced, so the same line starts the next page.
+            If intTop + 2 * sngTemp < e.MarginBounds.Bottom OrElse intTop = e.MarginBounds.Top Then
                 'Print the line.
                 e.Graphics.DrawString(strLine, font, System.Drawing.Brushes.Black, New System.Drawing.RectangleF(intLeft, intTop, 800, sngTemp), New StringFormat)
                 intTop = intTop + sngTemp
@@ -84,6 +85,7 @@ Public Class TextPrint
         pagenum = pagenum + 1
 
         'Print the footer, i.e. Page <pagenumber> <Title>
+        font.Dispose()
         font = New System.Drawing.Font("Arial", 10)
         strTemp = "Page " & CStr(pagenum) & " " & strPageTitle
         'Calculate the number of printing lines that the input line will require.
@@ -99,6 +101,7 @@ Public Class TextPrint
         ' The rectangle starts one measured width left of the right margin, so the date and time
         ' are right-aligned.
         e.Graphics.DrawString(strTemp, font, System.Drawing.Brushes.Black, New System.Drawing.RectangleF(e.MarginBounds.Right - sngWidth, e.MarginBounds.Bottom - sngFooterHeight, sngWidth, sngFooterHeight), New StringFormat)
+        font.Dispose()
 
         ' True only when the loop stopped for lack of room.
         e.HasMorePages = booAllPrinted

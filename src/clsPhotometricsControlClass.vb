@@ -96,7 +96,7 @@ Public Class clsPhotometricsControlClass
                 gbDataLogging.Enabled = True
                 tlbTextWindowPrint.Enabled = True
                 RaiseEvent ModeChangeEnable(True)
-                If booDataMissed Then Throw New clsMessaging(enudExceptionTypes.DiscardedWrite)
+                If booDataMissed Then Call New clsMessaging(enudExceptionTypes.DiscardedWrite).Report()
             End If
             tmrAutoRead.Enabled = chkAutoSample.Checked
         Catch cliMessage As clsMessaging
@@ -318,9 +318,14 @@ Public Class clsPhotometricsControlClass
         ' The value is rounded to the instrument's decimal places, and that rounded text is what
         ' gets sent.
         txtGotoWavelength.Text = FormatNumber(dblWavelength, CType(tmpParam.parWavelength.DecimalPlaces, Integer), , , TriState.False)
-        PhotoModeBusy("Changing wavelength")
-        cliInstrument.GotoWavelength(CDbl(Val(txtGotoWavelength.Text)))
-        PhotoModeBusy("")
+        Try
+            PhotoModeBusy("Changing wavelength")
+            cliInstrument.GotoWavelength(CDbl(Val(txtGotoWavelength.Text)))
+            PhotoModeBusy("")
+        Catch cliMessage As clsMessaging
+            cliMessage.Report()
+            PhotoModeBusy("")
+        End Try
         txtGotoWavelength.Text = ""
     End Sub
 

@@ -73,17 +73,16 @@ Public Class clsRS232Base
     Public ReadOnly Property proSecondsSinceLastSent() As Integer
         Get
             Dim spnLastSent As TimeSpan = Now.Subtract(datLastSent)
-            ' This is only the seconds part, 0 to 59; 75 s since the last send gives 15.
-            Return spnLastSent.Seconds
+            ' Whole seconds: 75.4 s since the last send gives 75.
+            Return CInt(Int(spnLastSent.TotalSeconds))
         End Get
     End Property
 
     Public ReadOnly Property proSecondsSinceLastReceived() As Double
         Get
             Dim spnLastReceived As TimeSpan = Now.Subtract(datLastReceived)
-            ' Seconds plus the milliseconds part: 2.35 s gives 2.35, but it restarts each minute,
-            ' so 61.2 s gives 1.2.
-            Return spnLastReceived.Seconds + (spnLastReceived.Milliseconds / 1000)
+            ' Seconds with their fraction: 2.35 s gives 2.35 and 61.2 s gives 61.2.
+            Return spnLastReceived.TotalSeconds
         End Get
     End Property
 
@@ -163,10 +162,10 @@ Public Class clsRS232Base
             Send(strTextToSend)
         Catch expt As CommPortException
             Dim strMessage As String = expt.Message
-            ' Only a "Send Timeout" message is rethrown. Any other CommPortException from Send
-            ' ends here.
+            ' Whatever its message, "Send Timeout" or another, a CommPortException from Send
+            ' reaches the caller.
             Select Case strMessage
-                Case "Send Timeout"
+                Case Else
                     Throw New clsMessaging(enudExceptionTypes.CommPortException, expt.Message)
             End Select
         End Try

@@ -16,16 +16,20 @@ Public MustInherit Class clsSyrono630x
         'compute a time delay (ms)
         dblDelay = Math.Abs(dblWavelength - dblOldWavelength) / 133.0 * 1000
 
-        'send command
-        CommsChannel.SendRS232("G" & CStr(dblWavelength) & vbCr)
+        Try
+            'send command, with a point before any decimals whatever the culture
+            CommsChannel.SendRS232("G" & dblWavelength.ToString(Globalization.CultureInfo.InvariantCulture) & vbCr)
 
-        'incorporate deliberate delay to prevent overlapping response
-        Threading.Thread.Sleep(CInt(dblDelay))
+            'incorporate deliberate delay to prevent overlapping response
+            Threading.Thread.Sleep(CInt(dblDelay))
 
-        'Restart autoread and return
-        GotoWavelength = dblWavelength
-        dblOldWavelength = dblWavelength
-        autoread = True
+            'return
+            GotoWavelength = dblWavelength
+            dblOldWavelength = dblWavelength
+        Finally
+            'Restart autoread, also when the send fails
+            autoread = True
+        End Try
     End Function
 
     Private dblOldWavelength As Double = 0.0
@@ -55,12 +59,16 @@ Public MustInherit Class clsSyrono630x
 
         dblFactor = CDbl(Format$(dblFactor, "0.000"))
 
-        ' send factor command
-        CommsChannel.SendRS232("F" & CStr(dblFactor) & vbCr)
+        Try
+            ' send factor command, with a point before the decimals whatever the culture
+            CommsChannel.SendRS232("F" & dblFactor.ToString(Globalization.CultureInfo.InvariantCulture) & vbCr)
 
-        'Restart autoread and return
-        SetFactor = dblFactor
-        autoread = True
+            'return
+            SetFactor = dblFactor
+        Finally
+            'Restart autoread, also when the send fails
+            autoread = True
+        End Try
     End Function
 
     ' ==================================================================
@@ -141,6 +149,9 @@ Public MustInherit Class clsSyrono630x
             Else
 
                 e.Report()
+                ' Polling goes on after the report, unless the port has closed: nothing opens it
+                ' again, so each poll would only repeat the report.
+                autoread = CommsChannel.proOnline
             End If
 
             ' Handle generic exceptions
@@ -222,24 +233,26 @@ Public Class clsSyrono6300
         intArb = autoread
         autoread = False
 
-        ' select lower bound of wavelength
-        CommsChannel.SendRS232("SC" & vbCr)
-        Delay(1.0) ' min cal at SE wavelength
+        Try
+            ' select lower bound of wavelength
+            CommsChannel.SendRS232("SC" & vbCr)
+            Delay(1.0) ' min cal at SE wavelength
 
-        ' send zero command
-        CommsChannel.SendRS232("Z" & vbCr)
-        Delay(1.0)
+            ' send zero command
+            CommsChannel.SendRS232("Z" & vbCr)
+            Delay(1.0)
 
-        ' select upper bound of wavelength
-        CommsChannel.SendRS232("SO" & vbCr)
-        Delay(1.0) ' max cal at SE wavelength
+            ' select upper bound of wavelength
+            CommsChannel.SendRS232("SO" & vbCr)
+            Delay(1.0) ' max cal at SE wavelength
 
-        ' send zero command
-        CommsChannel.SendRS232("Z" & vbCr)
-        Delay(1.0)
-
-        'Restart autoread
-        autoread = CBool(intArb)
+            ' send zero command
+            CommsChannel.SendRS232("Z" & vbCr)
+            Delay(1.0)
+        Finally
+            'Restart autoread, also when a send fails
+            autoread = CBool(intArb)
+        End Try
 
         ' fudge to reset data: more refined enhancement in future
         TimerAction()
@@ -284,12 +297,14 @@ Public Class clsSyrono6305
         intArb = autoread
         autoread = False
 
-        ' send zero command
-        CommsChannel.SendRS232("Z" & vbCr)
-        Delay(1.0)
-
-        'Restart autoread
-        autoread = CBool(intArb)
+        Try
+            ' send zero command
+            CommsChannel.SendRS232("Z" & vbCr)
+            Delay(1.0)
+        Finally
+            'Restart autoread, also when the send fails
+            autoread = CBool(intArb)
+        End Try
 
         ' fudge to reset data: more refined enhancement in future
         TimerAction()

@@ -184,7 +184,8 @@ Module mdlSupport
         For intIndex = 1 To Len(strIn)
             If Mid$(strIn, intIndex, 1) = " " Or Mid$(strIn, intIndex, 1) = Chr(9) Then 'FOund space or tab
                 strOut = strOut & " "
-                Do While intIndex < Len(strIn) And (Mid$(strIn, intIndex, 1) = " " Or Mid$(strIn, intIndex, 1) = Chr(9))
+                ' The run may end the string: then intIndex goes one past it, where Mid$ gives "".
+                Do While intIndex <= Len(strIn) And (Mid$(strIn, intIndex, 1) = " " Or Mid$(strIn, intIndex, 1) = Chr(9))
                     intIndex = intIndex + 1
                 Loop
                 ' Step back so that Next lands on that character.

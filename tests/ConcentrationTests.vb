@@ -23,6 +23,14 @@ Public Class ConcentrationTests
             Assert.Equal("2.500", Text(sesRun, "txtFactor"))
             Assert.Equal(Color.Black, cmdUpdate.ForeColor)
             Session.WaitFor(Function() Text(sesRun, "lblWavelength") = "600" AndAlso Text(sesRun, "lblConcentration") = "1.0", "the reading at 600 nm")
+            ' A send that fails is reported; the highlight stays and the controls come back.
+            sesRun.Concentration.cliInstrument.autoread = False
+            Dim colMessage As List(Of String) = sesRun.FailThePort()
+            Session.Enter(sesRun.Concentration, "txtFactor", "3")
+            Session.Click(sesRun.Concentration, "cmdUpdateInstrument")
+            Assert.Contains("An error occurred in the low-level communications" & vbCrLf, colMessage)
+            Assert.Equal(Color.Red, cmdUpdate.ForeColor)
+            Assert.True(Session.Find(Of TextBox)(sesRun.Concentration, "txtFactor").Enabled)
         End Using
     End Sub
 
@@ -65,6 +73,18 @@ Public Class ConcentrationTests
             Assert.Matches("^Standard: +1\.00$", strLines(7))
             Assert.Equal("No.     Abs      Conc     nm     Date     Time", strLines(10))
             Assert.Matches("^000   0\.250     1\.0 ppm    500 \d\d/\d\d/\d\d \d\d:\d\d:\d\d$", strLines(11))
+            ' Where a comma separates decimals, the instrument still gets a point.
+            sinInstrument.Sample("0.3")
+            Session.WaitFor(Function() Text(sesRun, "lblAbsorbance") = "0.300", "the absorbance 0.3")
+            Session.Find(Of TextBox)(sesRun.Concentration, "txtStandard").Text = "2"
+            Dim cltBefore As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+            Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+            Try
+                Session.Click(sesRun.Concentration, "cmdConCalToStandard")
+            Finally
+                Threading.Thread.CurrentThread.CurrentCulture = cltBefore
+            End Try
+            Assert.Equal("F6.667", sinInstrument.Commands().Last())
         End Using
     End Sub
 
@@ -81,6 +101,15 @@ Public Class ConcentrationTests
             Session.WaitFor(Function() Text(sesRun, "txtConData").Split({vbCrLf}, StringSplitOptions.None).Length = 2, "two readings", 4)
             chkAuto.Checked = False
             Assert.Equal("&Start", chkAuto.Text)
+            Assert.True(Session.Find(Of TabControl)(sesRun.Main, "tbcMain").TabPages(1).Enabled)
+            ' A run whose log writes failed reports them when stopped, and still frees the tabs.
+            Session.Find(Of TextBox)(sesRun.Concentration, "txtLogFilename").Text = IO.Path.Combine(Session.TempFolder(), "missing", "log.txt")
+            Session.Find(Of CheckBox)(sesRun.Concentration, "chkConDataLog").Checked = True
+            chkAuto.Checked = True
+            Session.WaitFor(Function() Text(sesRun, "txtConData").EndsWith("(File I/O Error)"), "a failed write", 4)
+            Dim colMessage As List(Of String) = Session.CloseMessageBox()
+            chkAuto.Checked = False
+            Assert.Equal({"One or more attempts to write to a file failed. Your data log will be incomplete." & vbCrLf}, colMessage)
             Assert.True(Session.Find(Of TabControl)(sesRun.Main, "tbcMain").TabPages(1).Enabled)
         End Using
     End Sub

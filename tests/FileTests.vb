@@ -75,6 +75,24 @@ Public Class DataTests
         Assert.Equal("", txtData.Text)
     End Sub
 
+    ''' <summary>
+    ''' A line that wraps to over half a page still prints, on a page of its own. Past ten pages
+    ''' the test stops the printing.
+    ''' </summary>
+    <Fact>
+    Public Sub ALineTallerThanHalfAPagePrintsOnOnePage()
+        Dim tprLong As New TextPrint With {.TextControlToPrint = New TextBox With {.Multiline = True, .Text = New String("x"c, 4000)}}
+        Dim docPrint As Drawing.Printing.PrintDocument = CType(GetType(TextPrint).GetField("_PrintDocument", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(tprLong), Drawing.Printing.PrintDocument)
+        docPrint.PrintController = New Drawing.Printing.PreviewPrintController
+        Dim intPages As Integer = 0
+        AddHandler docPrint.PrintPage, Sub(sender, e)
+                                           intPages += 1
+                                           If intPages = 10 Then e.HasMorePages = False
+                                       End Sub
+        docPrint.Print()
+        Assert.Equal(1, intPages)
+    End Sub
+
     <Fact>
     Public Sub PhotometricsDataToolbar()
         Using sesRun As New Session

@@ -20,6 +20,12 @@ Public Class MainWindowTests
             sesRun.Main.Application_Busy()
             Assert.Equal("Done.", sesRun.StatusText(3))
             Assert.True(tbcMain.Enabled)
+            ' Painting the tabs leaves the focus where the user put it.
+            Dim txtName As TextBox = Session.Reveal(Session.Find(Of TextBox)(sesRun.Concentration, "txtMethodName"))
+            txtName.Focus()
+            Session.Find(Of TabControl)(sesRun.Concentration, "tbcConcentration").Refresh()
+            Session.Pump(0.5)
+            Assert.True(txtName.Focused)
         End Using
     End Sub
 

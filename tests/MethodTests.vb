@@ -29,7 +29,8 @@ Public Class MethodTests
     <Fact>
     Public Sub SavedMethodOpensInAFreshProgramWithAllItsFields()
         Dim strFile As String = Path.Combine(Session.TempFolder(), "nitrate.xml")
-        Dim strFields() As String = {"12", "Nitrate test", "410", "2.500", "3.200", "mg/l", "0.01"}
+        ' The name ends in a tab, as a pasted one can.
+        Dim strFields() As String = {"12", "Nitrate test" & vbTab, "410", "2.500", "3.200", "mg/l", "0.01"}
         Dim strNames() As String = {"txtMethodID", "txtMethodName", "txtWavelength", "txtStandard", "txtFactor", "cmbUnits", "cmbResolution"}
         Using sesRun As New Session
             sesRun.StartAndOk()

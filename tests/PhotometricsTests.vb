@@ -30,6 +30,12 @@ Public Class PhotometricsTests
             Assert.Equal("500", Live(sesRun, "lblRealtimeNM"))
             sinInstrument.Sample("2.5")
             WaitForReading(sesRun, "OVER", "0.3")
+            ' A poll that fails is reported, and polling goes on once the port answers again.
+            Dim colMessage As List(Of String) = sesRun.FailThePort()
+            Session.WaitFor(Function() colMessage.Any(), "the port's error")
+            Assert.Equal({"Instrument is not connected" & vbCrLf}, colMessage)
+            sinInstrument.Sample("0.5")
+            WaitForReading(sesRun, "0.500", "31.6")
         End Using
     End Sub
 
@@ -48,6 +54,19 @@ Public Class PhotometricsTests
                 Session.WaitFor(Function() Live(sesRun, "lblRealtimeNM") = strPart(2).Substring(1), "the new wavelength " & strCase & " " & Live(sesRun, "lblRealtimeNM") & String.Join(",", sinInstrument.Lines()))
             End Using
         Next
+        ' A send that fails is reported; the controls come back and polling goes on.
+        Using sesRun As New Session
+            Dim sinInstrument As StandIn = sesRun.Instrument("6305")
+            sesRun.StartAndOk()
+            sesRun.Photometrics.cliInstrument.autoread = False
+            Dim colMessage As List(Of String) = sesRun.FailThePort()
+            Session.Enter(sesRun.Photometrics, "txtGotoWavelength", "600")
+            Session.Click(sesRun.Photometrics, "cmdGoto")
+            Assert.Contains("An error occurred in the low-level communications" & vbCrLf, colMessage)
+            Assert.True(Session.Find(Of Button)(sesRun.Photometrics, "cmdCalToBlank").Enabled)
+            sinInstrument.Sample("0.5")
+            WaitForReading(sesRun, "0.500", "31.6")
+        End Using
     End Sub
 
     <Fact>

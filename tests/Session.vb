@@ -76,6 +76,25 @@ Public Class Session
         Return Find(Of ConcentrationControlClass)(Main, "ConcentrationControlClass")
     End Function
 
+    ''' <summary>
+    ''' Closes the instrument's port, as a port that fails does. When a message box shows, the port
+    ''' is opened again and the message boxes then open are closed; their texts are returned.
+    ''' </summary>
+    Public Function FailThePort() As List(Of String)
+        Dim colText As New List(Of String)
+        Dim sclPort As SerialComms = Photometrics().cliInstrument.CommsChannel
+        WhenShown(Function(frm) frm.GetType().Name = "MessageBoxForm",
+                  Sub()
+                      sclPort.OpenPort(sclPort.proPort, 1200, 7, JH.CommBase.CommBase.Parity.odd, JH.CommBase.CommBase.StopBits.one)
+                      For Each frm As Form In Application.OpenForms.Cast(Of Form).Where(Function(frmOpen) frmOpen.GetType().Name = "MessageBoxForm").ToList()
+                          colText.Add(MessageText(frm))
+                          frm.Close()
+                      Next
+                  End Sub)
+        sclPort.Close()
+        Return colText
+    End Function
+
     Public Function StatusText(ByVal intPanel As Integer) As String
         Return Find(Of StatusBar)(Main, "stbMainStatus").Panels(intPanel).Text
     End Function
