@@ -161,13 +161,9 @@ Public Class clsRS232Base
             Next
             Send(strTextToSend)
         Catch expt As CommPortException
-            Dim strMessage As String = expt.Message
             ' Whatever its message, "Send Timeout" or another, a CommPortException from Send
             ' reaches the caller.
-            Select Case strMessage
-                Case Else
-                    Throw New clsMessaging(enudExceptionTypes.CommPortException, expt.Message)
-            End Select
+            Throw New clsMessaging(enudExceptionTypes.CommPortException, expt.Message)
         End Try
     End Sub
 
