@@ -1,6 +1,6 @@
 Option Strict Off
 Option Explicit On 
-Imports CommBase1
+Imports JH.CommBase
 
 Public Class DetectPortSplashForm
     Inherits System.Windows.Forms.Form

@@ -5,7 +5,7 @@ Imports System.IO
 Imports System.Xml
 Imports System.Xml.XPath
 Imports System.Xml.Serialization
-Imports CommBase1
+Imports JH.CommBase
 
 ''' <summary>
 ''' Binds on-screen controls to named XML elements so their values can be saved to a method file and

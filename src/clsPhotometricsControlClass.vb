@@ -1,5 +1,5 @@
 Option Explicit On 
-Imports CommBase1
+Imports JH.CommBase
 Imports System.Convert
 Imports System.IO
 Imports RTBExVB
