@@ -44,7 +44,7 @@ Public Class ConcentrationControlClass
             ' yet.
             If cliMethodFile.LoadMethodFile(rtbNotes) Then
                 ValidateMethodParameters()
-                MakeMeNoticable(cmdUpdateInstrument, True)
+                MakeMeNoticeable(cmdUpdateInstrument, True)
             End If
         Catch myError As clsMessaging
             myError.Report()
@@ -343,7 +343,7 @@ Public Class ConcentrationControlClass
         End Try
     End Sub
 
-    Private Sub chkAutoSample_CheckedChanged_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkAutoSample.CheckedChanged
+    Private Sub chkAutoSample_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkAutoSample.CheckedChanged
         Try
             If chkAutoSample.Enabled Then
                 dtReference = Now
@@ -393,7 +393,7 @@ Public Class ConcentrationControlClass
     Private Sub tmrAutoRead_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmrAutoRead.Tick
         If chkAutoSample.Checked Then
             If Not cliInstrument.proOnline Then
-                ' Unchecking runs the stop path of chkAutoSample_CheckedChanged_1, which restores
+                ' Unchecking runs the stop path of chkAutoSample_CheckedChanged, which restores
                 ' the disabled groups.
                 chkAutoSample.Checked = False
             Else
@@ -465,7 +465,7 @@ Public Class ConcentrationControlClass
 
     End Sub
 
-    Private Sub KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles cmbUnits.KeyDown, _
+    Private Sub MethodField_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles cmbUnits.KeyDown, _
         txtWavelength.KeyDown, _
         txtStandard.KeyDown, txtFactor.KeyDown, _
         txtMethodName.KeyDown, txtMethodID.KeyDown
@@ -502,7 +502,7 @@ Public Class ConcentrationControlClass
             dblReturned = cliInstrument.SetFactor(Val(txtFactor.Text))
             txtFactor.Text = Format$(dblReturned, "0.000")
             ' The highlight is cleared only after both values have been sent.
-            MakeMeNoticable(cmdUpdateInstrument, False)
+            MakeMeNoticeable(cmdUpdateInstrument, False)
             Conc_Mode_Busy()
         Catch myError As clsMessaging
             myError.Report()
@@ -511,12 +511,12 @@ Public Class ConcentrationControlClass
     End Sub
 
     Private Sub txtWavelength_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtWavelength.Validated
-        MakeMeNoticable(cmdUpdateInstrument, True)
+        MakeMeNoticeable(cmdUpdateInstrument, True)
     End Sub
 
     Private Sub txtFactor_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtFactor.Validated
         ValidateMethodParameters()
-        MakeMeNoticable(cmdUpdateInstrument, True)
+        MakeMeNoticeable(cmdUpdateInstrument, True)
     End Sub
     Private Sub tlbTextWindowPrint_ButtonClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ToolBarButtonClickEventArgs) Handles tlbTextWindowPrint.ButtonClick
 

@@ -100,7 +100,7 @@ Public Class MainForm
     End Sub
 
     'Main task during resize
-    Private Sub Form1_Resize(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Resize
+    Private Sub MainForm_Resize(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Resize
         tbcMain.Width = Me.ClientSize.Width
         tbcMain.Height = Me.ClientSize.Height - stbMainStatus.Height
     End Sub

@@ -96,6 +96,6 @@ End Enum
 
 Structure strdXMLMethodParameter
     Dim strXMLName As String
-    Dim ctlControlName As System.Windows.Forms.Control
+    Dim ctlControl As System.Windows.Forms.Control
     Dim booReloaded As Boolean
 End Structure

@@ -6,7 +6,7 @@ Public Class clsControlEnabling
 
     Public Structure ctlControl
         Dim ctlItem As System.Windows.Forms.Control
-        Dim booAvailableOffine As Boolean
+        Dim booAvailableOffline As Boolean
         Dim booAvailableLocked As Boolean
     End Structure
     Private ctrlsControls() As ctlControl
@@ -25,7 +25,7 @@ Public Class clsControlEnabling
         ReDim Preserve ctrlsControls(intArrayCount)
         ctrlsControls(intArrayCount).ctlItem = ctlControl
         ctrlsControls(intArrayCount).booAvailableLocked = booAvailLocked
-        ctrlsControls(intArrayCount).booAvailableOffine = booAvailOffline
+        ctrlsControls(intArrayCount).booAvailableOffline = booAvailOffline
         intArrayCount = intArrayCount + 1
         'If it is a combo box it needs to have the style changed (to drop list)
         If TypeOf (ctlControl) Is System.Windows.Forms.ComboBox Then
@@ -33,7 +33,6 @@ Public Class clsControlEnabling
                 .DropDownStyle = ComboBoxStyle.DropDownList
                 ' This forces the selected item in the combo.
                 .SelectedItem = .Text
-                ctlControl = CType(ctlControl, System.Windows.Forms.Control)
             End With
         End If
     End Sub
@@ -56,7 +55,7 @@ Public Class clsControlEnabling
                     booEnable = True
                 End If
             Else
-                If (ctrlsControls(intCount).booAvailableOffine = True) Then
+                If (ctrlsControls(intCount).booAvailableOffline = True) Then
                     booEnable = True
                 Else
                     booEnable = False

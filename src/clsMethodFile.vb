@@ -22,7 +22,7 @@ Public Class clsMethodFile
         ' Grows the array by one slot on each call, with intSize as the next free index. After
         ' three calls the slots are 0 to 2 and intSize is 3.
         ReDim Preserve stcParams(intSize)
-        stcParams(intSize).ctlControlName = ctlControl
+        stcParams(intSize).ctlControl = ctlControl
         stcParams(intSize).booReloaded = False
         stcParams(intSize).strXMLName = strName
         intSize = intSize + 1
@@ -59,10 +59,10 @@ Public Class clsMethodFile
                     xmlChildElement = xmlDoc.CreateElement((stcParams(intCnt).strXMLName))
                     ' Rich text is stored as RTF so formatting survives, and it is read back
                     ' through the Rtf property on load.
-                    If TypeOf stcParams(intCnt).ctlControlName Is RichTextBox Then
-                        strTextBoxVal = CType(stcParams(intCnt).ctlControlName, RichTextBox).Rtf
+                    If TypeOf stcParams(intCnt).ctlControl Is RichTextBox Then
+                        strTextBoxVal = CType(stcParams(intCnt).ctlControl, RichTextBox).Rtf
                     Else
-                        strTextBoxVal = stcParams(intCnt).ctlControlName.Text
+                        strTextBoxVal = stcParams(intCnt).ctlControl.Text
                     End If
                     xmlChildElement.AppendChild(xmlDoc.CreateTextNode((strTextBoxVal)))
 
@@ -128,14 +128,14 @@ Public Class clsMethodFile
                     'Find the corresponding control
                     For I = 0 To UBound(stcParams)
                         If stcParams(I).strXMLName = XMLMethodNode.Name Then
-                            If TypeOf stcParams(I).ctlControlName Is RichTextBox Then
-                                CType(stcParams(I).ctlControlName, RichTextBox).Rtf = XMLMethodNode.FirstChild.Value
+                            If TypeOf stcParams(I).ctlControl Is RichTextBox Then
+                                CType(stcParams(I).ctlControl, RichTextBox).Rtf = XMLMethodNode.FirstChild.Value
                             Else
                                 ' An empty element has no text node, so the control is cleared.
                                 If IsNothing(XMLMethodNode.FirstChild) Then
-                                    stcParams(I).ctlControlName.Text = ""
+                                    stcParams(I).ctlControl.Text = ""
                                 Else
-                                    stcParams(I).ctlControlName.Text = XMLMethodNode.FirstChild.Value
+                                    stcParams(I).ctlControl.Text = XMLMethodNode.FirstChild.Value
                                 End If
                             End If
                             stcParams(I).booReloaded = True

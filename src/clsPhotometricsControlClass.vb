@@ -205,24 +205,24 @@ Public Class clsPhotometricsControlClass
     Private Sub Add_To_Datalog(ByVal strText As String)
         Dim strLines() As String
         Dim intCounter As Int32
-        Dim bltError As Boolean
+        Dim booWriteFailed As Boolean
         Dim strChar As String
-        bltError = False
+        booWriteFailed = False
         Try
             strLines = Split(strText, vbCrLf)
             For intCounter = 0 To UBound(strLines)
                 strChar = strLines(intCounter)
                 If strChar <> "OK" AndAlso strChar <> " " AndAlso strChar <> "" Then
-                    Dim strGarf As String = ""
+                    Dim strError As String = ""
                     If chkDataLog.Checked Then
                         Try
                             WriteToLogFile(txtLogFilename.Text, strLines(intCounter), False)
                         Catch ex As clsMessaging
-                            bltError = True
-                            strGarf = " (File I/O Error)"
+                            booWriteFailed = True
+                            strError = " (File I/O Error)"
                         End Try
                     End If
-                    txtData.Text += strLines(intCounter) & strGarf & vbCrLf
+                    txtData.Text += strLines(intCounter) & strError & vbCrLf
                 End If
             Next
             If Len(txtData.Text) > 0 Then
@@ -231,7 +231,7 @@ Public Class clsPhotometricsControlClass
             End If
             ' Callers clear booDataMissed before reading and check it afterwards to report
             ' discarded writes.
-            If bltError = True Then booDataMissed = True
+            If booWriteFailed = True Then booDataMissed = True
             Exit Sub
         Catch ex As clsMessaging
             ex.Report()

@@ -46,7 +46,7 @@ Public MustInherit Class clsSyrono630x
 
     Public Overrides Function SetFactor(ByVal dblFactor As Double) As Double
 
-        ' Pause pause autoread
+        ' Pause autoread
         autoread = False
 
         If (dblFactor < parFactor.minValue) Then _
@@ -93,7 +93,7 @@ Public MustInherit Class clsSyrono630x
 
                 Case 0
 
-                    ' Pause pause autoread
+                    ' Pause autoread
                     autoread = False
 
                     ' Send query command
@@ -117,7 +117,7 @@ Public MustInherit Class clsSyrono630x
 
                 Case 1
 
-                    ' Pause pause autoread
+                    ' Pause autoread
                     autoread = False
 
                     ' Send query command
@@ -227,10 +227,10 @@ Public Class clsSyrono6300
     ' RETS: NONE
     ' ==================================================================
     Public Overrides Sub ZeroCal()
-        Dim intArb As Object
+        Dim booAutoread As Boolean
 
         ' Pause autoread
-        intArb = autoread
+        booAutoread = autoread
         autoread = False
 
         Try
@@ -251,7 +251,7 @@ Public Class clsSyrono6300
             Delay(1.0)
         Finally
             'Restart autoread, also when a send fails
-            autoread = CBool(intArb)
+            autoread = booAutoread
         End Try
 
         ' fudge to reset data: more refined enhancement in future
@@ -291,10 +291,10 @@ Public Class clsSyrono6305
     End Sub
 
     Public Overrides Sub ZeroCal()
-        Dim intArb As Object
+        Dim booAutoread As Boolean
 
-        ' Pause pause autoread
-        intArb = autoread
+        ' Pause autoread
+        booAutoread = autoread
         autoread = False
 
         Try
@@ -303,7 +303,7 @@ Public Class clsSyrono6305
             Delay(1.0)
         Finally
             'Restart autoread, also when the send fails
-            autoread = CBool(intArb)
+            autoread = booAutoread
         End Try
 
         ' fudge to reset data: more refined enhancement in future

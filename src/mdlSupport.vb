@@ -300,9 +300,9 @@ Module mdlSupport
 
     End Function
 
-    Public Sub MakeMeNoticable(ByVal cmdButton As System.Windows.Forms.Button, ByVal booNoticable As Boolean)
+    Public Sub MakeMeNoticeable(ByVal cmdButton As System.Windows.Forms.Button, ByVal booNoticeable As Boolean)
 
-        If booNoticable Then
+        If booNoticeable Then
             cmdButton.ForeColor = Color.Red
         Else
             cmdButton.ForeColor = Color.Black
@@ -316,7 +316,7 @@ Module mdlSupport
     ''' </summary>
     Public Sub SaveTextBox(ByVal txtControl As System.Windows.Forms.TextBox, ByVal txtFileName As String)
 
-        Dim frluRecord As System.IO.FileStream
+        Dim fsRecord As System.IO.FileStream
         Dim strmRecord As System.IO.StreamWriter
         Dim strText As String
         Dim strFileNameDef As String
@@ -324,30 +324,30 @@ Module mdlSupport
         'Save the contents of a textbox to disk."
 
         Try
-            Dim OpenFileDialog1 As New System.Windows.Forms.SaveFileDialog()
-            With OpenFileDialog1
+            Dim dlgSaveDialog As New System.Windows.Forms.SaveFileDialog()
+            With dlgSaveDialog
                 .Title = "Save the contents of the textbox"
                 .FileName = txtFileName
                 .DefaultExt = ".txt"
                 .Filter = "Text files (*.txt)|*.txt|All files(*.*)|*.*"
                 .RestoreDirectory = True
             End With
-            If OpenFileDialog1.ShowDialog() = DialogResult.OK Then
+            If dlgSaveDialog.ShowDialog() = DialogResult.OK Then
                 'Open a new stream for writing.
                 strText = txtControl.Text
-                strFileNameDef = OpenFileDialog1.FileName
-                frluRecord = New System.IO.FileStream(strFileNameDef, IO.FileMode.Create, IO.FileAccess.Write, IO.FileShare.Read)
-                strmRecord = New System.IO.StreamWriter(frluRecord)
+                strFileNameDef = dlgSaveDialog.FileName
+                fsRecord = New System.IO.FileStream(strFileNameDef, IO.FileMode.Create, IO.FileAccess.Write, IO.FileShare.Read)
+                strmRecord = New System.IO.StreamWriter(fsRecord)
 
                 'Write the File.
                 strmRecord.WriteLine(strText)
                 'Fiddle about to ensure the file is closed properly
                 'and can be re-opened immediately.
                 strmRecord.Close()
-                frluRecord.Close()
-                Dim xyz As New AppMessage("File saved.")
+                fsRecord.Close()
+                Dim amsSaved As New AppMessage("File saved.")
             Else
-                Dim xyz As New AppMessage("File not saved.")
+                Dim amsNotSaved As New AppMessage("File not saved.")
             End If
         Catch errError As Exception
             Dim clsErrorMessage As New clsMessaging(enudExceptionTypes.eException, errError.Message)
