@@ -1,5 +1,5 @@
 ''' <summary>
-''' Jobs 15, 18 and 19 on the Concentration tab.
+''' The Concentration tab: Update Instrument, live concentration, calibrations, reading and auto-read.
 ''' </summary>
 Public Class ConcentrationTests
 

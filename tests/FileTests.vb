@@ -2,7 +2,7 @@ Imports System.IO
 Imports System.Text
 
 ''' <summary>
-''' Jobs 12, 13 and 19: data logging and the data toolbar on both tabs.
+''' Data logging and the data toolbar on both tabs.
 ''' </summary>
 Public Class DataTests
 

@@ -1,5 +1,5 @@
 ''' <summary>
-''' Jobs 4, 6, 20 and 21: the main window, help, messages and the debug dialog.
+''' The main window, help, messages and the debug dialog.
 ''' </summary>
 Public Class MainWindowTests
 

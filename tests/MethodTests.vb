@@ -2,7 +2,7 @@ Imports System.IO
 Imports System.Xml
 
 ''' <summary>
-''' Jobs 14, 16 and 17: method settings, method files and the notes printing.
+''' Method settings, method files and the notes printing.
 ''' </summary>
 Public Class MethodTests
 

@@ -1,7 +1,7 @@
 Imports System.Text.RegularExpressions
 
 ''' <summary>
-''' Jobs 7 to 11 on the Photometrics tab, and the tab locking of job 4.
+''' The Photometrics tab: live readings, goto, calibration, reading, and auto-read with its tab locking.
 ''' </summary>
 Public Class PhotometricsTests
 

@@ -1,7 +1,7 @@
 Imports Microsoft.Win32
 
 ''' <summary>
-''' Jobs 1 to 3: detection, the trial and registration panel, and the offline start.
+''' Detection, the trial and registration panel, and the offline start.
 ''' </summary>
 Public Class StartTests
 
@@ -32,7 +32,7 @@ Public Class StartTests
 End Class
 
 ''' <summary>
-''' Jobs 1, 2 and 5 with the instrument stand-in on a port.
+''' Detection, the trial panel and the comms status with the instrument stand-in on a port.
 ''' </summary>
 Public Class DetectionTests
 
