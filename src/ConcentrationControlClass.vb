@@ -70,7 +70,6 @@ Public Class ConcentrationControlClass
 
     Private Sub cmdConCalToStandard_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdConCalToStandard.Click
         Try
-            Dim strCallArguments() As String = {""}
             Conc_Mode_Busy("Calibrating to standard")
             Dim dblAbsorbance As Double = cliInstrument.Absorbance.AsDouble
             ' The factor maps the standard's absorbance to its stated value, e.g. standard 1.00 at

@@ -6,14 +6,14 @@ Public Class LiveReading
     Private dblMinValue As Double
     Private dblMaxValue As Double
     Private intChars As Integer
-    Public intDecimals As String
+    Public intDecimals As Integer
 
-    Public Property AsDouble() As Object
+    Public Property AsDouble() As Double
         Get
             AsDouble = dblValue
         End Get
-        Set(ByVal value As Object)
-            dblValue = CDbl(value)
+        Set(ByVal value As Double)
+            dblValue = value
         End Set
     End Property
 
@@ -28,7 +28,7 @@ Public Class LiveReading
             ElseIf dblValue > dblMaxValue Then
                 strValue = "OVER"
             Else
-                strValue = FormatNumber(dblValue, CInt(intDecimals), , , TriState.False)
+                strValue = FormatNumber(dblValue, intDecimals, , , TriState.False)
             End If
 
             'right-align the string in a fixed width
@@ -44,6 +44,6 @@ Public Class LiveReading
         dblMinValue = dblMin
         dblMaxValue = dblMax
         intChars = intCharsInString
-        intDecimals = CStr(intDecPlaces)
+        intDecimals = intDecPlaces
     End Sub
 End Class

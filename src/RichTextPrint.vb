@@ -31,7 +31,6 @@ Public Class RichTextPrint
         Dim font As System.Drawing.Font
         Dim strTemp As String
         Dim sngWidth As Single
-        Dim sngHeight As Single
 
         intLeft = e.MarginBounds.Left    'x coordinate of top left.
 
@@ -46,14 +45,12 @@ Public Class RichTextPrint
         font = New System.Drawing.Font("Arial", 10)
         strTemp = "Page " & CStr(pagenum) & " " & strPageTitle
         'Calculate the number of printing lines that the input line will require.
-        sngHeight = e.Graphics.MeasureString(strTemp, font).Width
-        sngFooterHeight = CType(System.Math.Ceiling((sngHeight / 800)) * sngFooterHeight, Single) 'How many lines?
-        e.Graphics.DrawString(strTemp, font, System.Drawing.Brushes.Black, New System.Drawing.RectangleF(intLeft, CType(e.MarginBounds.Bottom - sngFooterHeight, Single), 800, sngFooterHeight), New StringFormat)
+        sngWidth = e.Graphics.MeasureString(strTemp, font).Width
+        sngFooterHeight = CType(System.Math.Ceiling((sngWidth / 800)) * sngFooterHeight, Single) 'How many lines?
+        e.Graphics.DrawString(strTemp, font, System.Drawing.Brushes.Black, New System.Drawing.RectangleF(intLeft, e.MarginBounds.Bottom - sngFooterHeight, 800, sngFooterHeight), New StringFormat)
         strTemp = CStr(Now)
-        sngHeight = e.Graphics.MeasureString(strTemp, font).Width
-        sngFooterHeight = CType(System.Math.Ceiling((sngHeight / 800)) * sngFooterHeight, Single) 'Or should I just allow one line?
-        sngHeight = e.Graphics.MeasureString(strTemp, font).Width
-        sngWidth = sngHeight
+        sngWidth = e.Graphics.MeasureString(strTemp, font).Width
+        sngFooterHeight = CType(System.Math.Ceiling((sngWidth / 800)) * sngFooterHeight, Single) 'Or should I just allow one line?
         e.Graphics.DrawString(strTemp, font, System.Drawing.Brushes.Black, New System.Drawing.RectangleF(e.MarginBounds.Right - sngWidth, e.MarginBounds.Bottom - sngFooterHeight, sngWidth, sngFooterHeight), New StringFormat)
         font.Dispose()
 

@@ -69,7 +69,6 @@ Public Class TabControlEx
             sbrush = Brushes.Gray
         End If
 
-        boundsRect = New RectangleF(boundsRect.X, boundsRect.Y, boundsRect.Width, boundsRect.Height)
         Dim strFormat As StringFormat = New StringFormat()
         strFormat.Alignment = StringAlignment.Center
         strFormat.LineAlignment = StringAlignment.Center
@@ -80,16 +79,8 @@ Public Class TabControlEx
             fontBold = New Font(e.Font, FontStyle.Bold)
             e.Graphics.DrawString(TabPages(e.Index).Text, fontBold, sbrush, boundsRect, strFormat)
             fontBold.Dispose()
-            Dim intx As Integer
-            intx = 5
-            Dim inty As Integer
-            inty = 4
         Else
             e.Graphics.DrawString(TabPages(e.Index).Text, e.Font, sbrush, boundsRect, strFormat)
-            Dim intx As Integer
-            intx = 2
-            Dim inty As Integer
-            inty = 4
         End If
         bkBrush.Dispose()
         strFormat.Dispose()

@@ -35,23 +35,18 @@ Public Class TextPrint
         Dim strLine As String
         Dim sngLineHeight As Single
         Dim sngTemp As Single
-        Dim intMaxPoint As Single = 0
-        Dim intTop As Single = CType(e.MarginBounds.Top, Single)
+        Dim sngTop As Single = e.MarginBounds.Top
         Dim booAllPrinted As Boolean
-        Dim sngHeight As Single
+        Dim sngWidth As Single
 
         intLeft = e.MarginBounds.Left    'x coordinate of top left.
         strLine = Nothing
         font = New System.Drawing.Font("Courier New", 12)
 
-        '1. Determine intMaxLines (the number of lines that will fit onto the page)
-        sngLineHeight = 0
-
         booAllPrinted = False
 
         'Calculate the line height in pixels for the selected font.
         sngLineHeight = font.GetHeight(e.Graphics)
-        intMaxPoint = e.MarginBounds.Height / sngLineHeight
 
         'Print the big text.
         While Not booAllPrinted And bigcount < TextControlToPrint.Lines.Length
@@ -60,19 +55,19 @@ Public Class TextPrint
             strLine = TextControlToPrint.Lines(bigcount)
 
             'Calculate the number of printing lines that the input line will require.
-            sngHeight = e.Graphics.MeasureString(strLine, font).Width
+            sngWidth = e.Graphics.MeasureString(strLine, font).Width
             ' Lines are drawn into an 800-wide rectangle, so the measured width divided by 800,
             ' rounded up, gives the wrapped line count. Example: a width of 1700 needs 3 line
             ' heights.
-            sngTemp = CType(System.Math.Ceiling((sngHeight / 800)) * sngLineHeight, Single) 'How many lines?
+            sngTemp = CType(System.Math.Ceiling((sngWidth / 800)) * sngLineHeight, Single) 'How many lines?
 
             ' A line is placed only if twice its height fits above the bottom margin, or if it
             ' starts the page, so that a line too tall for that still prints. Otherwise the page
             ' ends, and bigcount is not advanced, so the same line starts the next page.
-            If intTop + 2 * sngTemp < e.MarginBounds.Bottom OrElse intTop = e.MarginBounds.Top Then
+            If sngTop + 2 * sngTemp < e.MarginBounds.Bottom OrElse sngTop = e.MarginBounds.Top Then
                 'Print the line.
-                e.Graphics.DrawString(strLine, font, System.Drawing.Brushes.Black, New System.Drawing.RectangleF(intLeft, intTop, 800, sngTemp), New StringFormat)
-                intTop = intTop + sngTemp
+                e.Graphics.DrawString(strLine, font, System.Drawing.Brushes.Black, New System.Drawing.RectangleF(intLeft, sngTop, 800, sngTemp), New StringFormat)
+                sngTop = sngTop + sngTemp
                 count = count + 1
                 bigcount = bigcount + 1
             Else
@@ -89,15 +84,13 @@ Public Class TextPrint
         font = New System.Drawing.Font("Arial", 10)
         strTemp = "Page " & CStr(pagenum) & " " & strPageTitle
         'Calculate the number of printing lines that the input line will require.
-        sngHeight = e.Graphics.MeasureString(strTemp, font).Width
+        sngWidth = e.Graphics.MeasureString(strTemp, font).Width
         ' Footer height uses the Courier body line height, not the Arial footer font.
-        sngFooterHeight = CType(System.Math.Ceiling((sngHeight / 800)) * sngLineHeight, Single) 'How many lines?
-        e.Graphics.DrawString(strTemp, font, System.Drawing.Brushes.Black, New System.Drawing.RectangleF(intLeft, CType(e.MarginBounds.Bottom - sngFooterHeight, Single), 800, sngFooterHeight), New StringFormat)
+        sngFooterHeight = CType(System.Math.Ceiling((sngWidth / 800)) * sngLineHeight, Single) 'How many lines?
+        e.Graphics.DrawString(strTemp, font, System.Drawing.Brushes.Black, New System.Drawing.RectangleF(intLeft, e.MarginBounds.Bottom - sngFooterHeight, 800, sngFooterHeight), New StringFormat)
         strTemp = CStr(Now)
-        sngHeight = e.Graphics.MeasureString(strTemp, font).Width
-        sngFooterHeight = CType(System.Math.Ceiling((sngHeight / 800)) * sngLineHeight, Single) 'Or should I just allow one line?
-        sngHeight = e.Graphics.MeasureString(strTemp, font).Width
-        Dim sngWidth As Single = sngHeight
+        sngWidth = e.Graphics.MeasureString(strTemp, font).Width
+        sngFooterHeight = CType(System.Math.Ceiling((sngWidth / 800)) * sngLineHeight, Single) 'Or should I just allow one line?
         ' The rectangle starts one measured width left of the right margin, so the date and time
         ' are right-aligned.
         e.Graphics.DrawString(strTemp, font, System.Drawing.Brushes.Black, New System.Drawing.RectangleF(e.MarginBounds.Right - sngWidth, e.MarginBounds.Bottom - sngFooterHeight, sngWidth, sngFooterHeight), New StringFormat)

@@ -185,13 +185,11 @@ Public Class clsPhotometricsControlClass
     End Sub
     Private Sub GetLogfileName()
         Dim cliSaveLogfile As New SaveFileDialog
-        Dim strText As String
 
         cliSaveLogfile.Filter = "Text Files (*.txt)|*.txt"
         ' Picking an existing file gives no overwrite prompt.
         cliSaveLogfile.OverwritePrompt = False
-        strText = txtLogFilename.Text
-        cliSaveLogfile.FileName = strText
+        cliSaveLogfile.FileName = txtLogFilename.Text
         If cliSaveLogfile.ShowDialog = DialogResult.OK Then
             txtLogFilename.Text = cliSaveLogfile.FileName
         End If
@@ -302,25 +300,23 @@ Public Class clsPhotometricsControlClass
 
     Private Sub cmdGoto_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdGoto.Click
         Dim dblWavelength As Double
-        Dim tmpParam As Spectrophotometer
 
         If txtGotoWavelength.Text = "" Then
             Exit Sub
         End If
 
-        tmpParam = cliInstrument
-        dblWavelength = CDbl(Val(txtGotoWavelength.Text))
+        dblWavelength = Val(txtGotoWavelength.Text)
         ' Out-of-range entries are clamped. For example, an entry below minValue is raised to
         ' minValue.
-        If dblWavelength < tmpParam.parWavelength.minValue Then dblWavelength = tmpParam.parWavelength.minValue
-        If dblWavelength > tmpParam.parWavelength.maxValue Then dblWavelength = tmpParam.parWavelength.maxValue
+        If dblWavelength < cliInstrument.parWavelength.minValue Then dblWavelength = cliInstrument.parWavelength.minValue
+        If dblWavelength > cliInstrument.parWavelength.maxValue Then dblWavelength = cliInstrument.parWavelength.maxValue
         ' Group digits are turned off because Val stops at a comma: "1,000" would read back as 1.
         ' The value is rounded to the instrument's decimal places, and that rounded text is what
         ' gets sent.
-        txtGotoWavelength.Text = FormatNumber(dblWavelength, CType(tmpParam.parWavelength.DecimalPlaces, Integer), , , TriState.False)
+        txtGotoWavelength.Text = FormatNumber(dblWavelength, cliInstrument.parWavelength.DecimalPlaces, , , TriState.False)
         Try
             PhotoModeBusy("Changing wavelength")
-            cliInstrument.GotoWavelength(CDbl(Val(txtGotoWavelength.Text)))
+            cliInstrument.GotoWavelength(Val(txtGotoWavelength.Text))
             PhotoModeBusy("")
         Catch cliMessage As clsMessaging
             cliMessage.Report()
