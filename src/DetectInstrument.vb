@@ -56,18 +56,11 @@ Public Class DetectInstrument
 
         ' Only a 6300 or 6305 counts as found, so any other reply gives False even though the port
         ' answered.
-        If (strType <> "6300") And (strType <> "6305") Then
+        If (strType <> con6300Instrument) And (strType <> con6305Instrument) Then
             booResult = False
             ' An unrecognised reply is not kept, so no instrument reads as None.
             strType = "None"
         End If
-
-        Select Case strType
-            Case "6300"
-                strType = "6300"
-            Case "6305"
-                strType = "6305"
-        End Select
 
         'Return the condition
         Return booResult

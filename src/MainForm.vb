@@ -47,7 +47,7 @@ Public Class MainForm
                                                         "namSyrono.SyronoSplash.bmp"))
 
         'Set up help
-        hlpMain.HelpNamespace = "63-Zero Help.chm"
+        hlpMain.HelpNamespace = conHelpFile
 
         'Set up registration details
         Dim clsReg As New clsRegistration()
@@ -57,9 +57,9 @@ Public Class MainForm
         Select Case frmSplash.instrumentID
             ' Only these IDs get a live instrument. Any other value, including an empty one, gives
             ' the offline instrument.
-            Case "6300"
+            Case con6300Instrument
                 cliInstrument = New clsSyrono6300(frmSplash.Port)
-            Case "6305"
+            Case con6305Instrument
                 cliInstrument = New clsSyrono6305(frmSplash.Port)
             Case Else
                 cliInstrument = New OfflineSpectrophotometer()

@@ -261,7 +261,7 @@ Public Class clsSyrono6300
     End Sub
 
     Public Overrides Function InstrumentModel() As String
-        Return "6300"
+        Return con6300Instrument
     End Function
 End Class
 
@@ -323,6 +323,6 @@ Public Class clsSyrono6305
     End Sub
 
     Public Overrides Function InstrumentModel() As String
-        Return "6305"
+        Return con6305Instrument
     End Function
 End Class
