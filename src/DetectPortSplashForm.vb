@@ -43,12 +43,7 @@ Public Class DetectPortSplashForm
     End Sub
 
     Public Sub Detect()
-        Dim blnFound As Boolean, blnOK As Boolean
-
         Try
-            blnFound = True
-            blnOK = True
-
             Me.lblInfo.Text = "Please wait while your PC is scanned to see if any instruments are attached..."
             MyDoevents()
             Refresh()
